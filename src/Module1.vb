@@ -24,7 +24,7 @@ Module Module1
             Console.WriteLine("Serial#          : " & Drvr.System.SerialNumber)
 
             'read error information from the instument
-            ReadInstruemtError(Drvr)
+            ReadInstrumentError(Drvr)
 
         Catch ex As Exception
 
@@ -52,7 +52,7 @@ Module Module1
     End Sub 'Main
 
     'This call is used to read error information from the instrument 
-    Public Sub ReadInstruemtError(ByVal agDrvr As Ivi.Driver.Interop.IIviDriver)
+    Public Sub ReadInstrumentError(ByVal agDrvr As Ivi.Driver.Interop.IIviDriver)
 
         Dim intVal As Object
         Dim strVal As Object
